@@ -1,0 +1,291 @@
+Imports System.IO
+Imports System.Net.Http
+Imports System.Text.Json
+
+Module LoadTradingData
+    Public RootPath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & Path.DirectorySeparatorChar & "TradingEngine\"
+    Public DataPath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & Path.DirectorySeparatorChar & "StockTrader\Data\"
+    ''' <summary>
+    ''' Returns the ticker in the form the given provider expects. Unknown providers and Stooq get
+    ''' it back only trimmed.
+    ''' </summary>
+    Public Function ConvertSymbol(symbl As String, source As String) As String
+        symbl = symbl.Trim
+        Select Case source
+            Case "Stooq"
+                'Stooq mostly uses plain tickers with exchange suffixes for non-US stocks.
+                'Most just use BRK-B instead of BRK.B on Yahoo.
+                'So generally leave as is
+            Case "Tiingo", "AlphaVantage"
+                ' InStr is 1-based, and 0 means there is no dot, so the symbol is kept whole.
+                Dim x As Integer = InStr(symbl, ".")
+                If x > 0 Then symbl = Mid(symbl, 1, x - 1)
+                'Convert SGA.TO to SGA or BP.L to BP
+        End Select
+        Return symbl
+    End Function
+    ''' <summary>
+    ''' Downloads a year of daily prices for each portfolio holding and saves one CSV per holding in
+    ''' DataPath. On an empty reply it falls back to the other provider.
+    ''' </summary>
+    Public Async Function ProcessQueue() As Task(Of Boolean)
+        'Request is to download a CSV file from Tiingo for each symbol in the portfolio DataGridView and save to the Data directory
+        Dim ResponseText As String
+        Dim tempText As New System.Text.StringBuilder
+        Dim NewDataRequested As Boolean = TradingEngine.NewDataRequested
+        Dim APIProvider As String = TradingEngine.APIProvider
+        Dim APIKey As String = TradingEngine.APIKey
+        ' An empty provider is saved as Tiingo so the choice persists.
+        If APIProvider = "" Then
+            'If no API provider is selected, default to Tiingo
+            TradingEngine.APIProvider = "Tiingo"
+            APIKey = "YOUR_TIINGO_API_KEY"
+            APIProvider = TradingEngine.APIProvider
+            TradingEngine.SaveConfig()
+        End If
+        Dim url As String
+        Dim newFile As String
+        Dim fromDate As Date = DateTime.Today.AddDays(-365)
+        Dim toDate As Date = DateTime.Today
+        Dim highestDate As DateTime
+        Dim outfile As StreamWriter
+        Dim TmpFile As String
+        Dim outfile2 As StreamWriter
+        Dim symbols As New Queue(Of String)
+        Dim portfolioSymbols As New Queue(Of String)
+        Dim retryCount As Integer
+        Dim requestCount As Integer
+        Dim symbl As String
+        Dim tickr As String = ""
+        Dim line As String
+        Dim templine As String
+        Dim filepath As String
+        Dim response As HttpResponseMessage
+        Dim delay As Integer
+        Dim responseBody As String
+        Dim hasError As Boolean = False
+        Dim dateString As String
+        Dim openPrice As String
+        Dim highPrice As String
+        Dim lowPrice As String
+        Dim closePrice As String
+        Dim volume As String
+        If requestCount >= TradingEngine.maxDailyRequests And TradingEngine.maxHourlyRequests <> 0 Then
+            MessageBox.Show("Daily Request Limit Reached")
+            Exit Function
+        End If
+        ' Each portfolio line needs at least two comma fields: the first names the data file and
+        ' the second is the ticker. Both queues are dequeued together, so they stay aligned.
+        For Each line In TradingEngine.MyPortfolio
+            Dim parts As String() = Split(line, ",")
+            portfolioSymbols.Enqueue(parts(0))
+            symbols.Enqueue(parts(1))
+        Next
+        TradingEngine.Cursor = Cursors.WaitCursor
+        ' Lets the wait cursor paint before the loading window opens.
+        Application.DoEvents()
+        frmLoading.Show()
+        NewDataRequested = True
+        Using client As New HttpClient
+            client.DefaultRequestHeaders.Add("User-Agent", "Mozilla/5.0")
+
+            While symbols.Count > 0
+                symbl = portfolioSymbols.Dequeue
+                Dim tmpSym As String = symbols.Dequeue
+                tmpSym = tmpSym.Trim.ToUpper
+                Dim recordCount As Integer
+                ' The file name has already been dequeued, so skipping here keeps the two queues
+                ' aligned.
+                If tmpSym = Nothing Or tmpSym = "" Then
+                    Continue While
+                End If
+                tickr = ConvertSymbol(tmpSym, APIProvider)
+                newFile = System.IO.Path.Combine(DataPath, symbl & ".csv")
+                TmpFile = System.IO.Path.Combine(DataPath, symbl & ".tmp")
+
+                ' skip symbols whose data file is empty
+                Dim fileInfo As New FileInfo(newFile)
+                ' A zero-length CSV marks a holding that is not refreshed.
+                If fileInfo.Length = 0 Then
+                    Continue While
+                End If
+' Each provider switch jumps back here to rebuild the key, delay and url for the same symbol
+' before requesting again.
+Reselect:
+                If APIProvider = "AlphaVantage" Then
+                    APIKey = "YOUR_ALPHAVANTAGE_API_KEY"
+                    delay = 12000 'Alpha Vantage has a limit of 5 calls per minute for free API keys
+                    url = String.Format("https://www.alphavantage.co/query?function=TIME_SERIES_DAILY&symbol={0}&outputsize=compact&apikey={1}", tickr, APIKey)
+                ElseIf APIProvider = "Tiingo" Then
+                    ' This is a rolling window of 365 days ending today.
+                    fromDate = DateTime.Today.AddDays(-365)
+                    toDate = DateTime.Today
+                    APIKey = "YOUR_TIINGO_API_KEY"
+                    ' This is 1.2 seconds between Tiingo requests.
+                    delay = 1200
+                    url = String.Format("https://api.tiingo.com/tiingo/daily/{0}/prices?startDate={1:yyyy-MM-dd}&endDate={2:yyyy-MM-dd}&token={3}",
+                            tickr, fromDate, toDate, APIKey)
+                End If
+                If String.IsNullOrWhiteSpace(url) Then
+                    Continue While
+                End If
+                ' Counts every request made, including repeats after a provider switch.
+                requestCount += 1
+                Try
+                    response = Await client.GetAsync(url)
+                    ' Answering Yes still reads the body, and the empty or error checks below
+                    ' decide whether it is used.
+                    If Not response.IsSuccessStatusCode Then
+                        If MsgBox("Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Error loading data for " & symbl) = MsgBoxResult.No Then
+                            frmLoading.Close()
+                            TradingEngine.Cursor = Cursors.Default
+                            Exit Function
+                        End If
+                    End If
+                    ResponseText = Await response.Content.ReadAsStringAsync()
+                    ResponseText = ResponseText.Trim
+                    ' A key-detection message switches the provider to Tiingo and repeats the
+                    ' request for this symbol.
+                    If InStr(ResponseText, "We have detected your API key") Then
+                        APIProvider = "Tiingo"
+                        GoTo Reselect
+                    End If
+                    ' Tiingo returns "[]" when it has no prices for the ticker.
+                    If String.IsNullOrWhiteSpace(ResponseText) OrElse ResponseText.Trim = "[]" Then
+                        ' hasError is never cleared, so an empty reply can switch providers at
+                        ' most once in the whole run; after that, empty replies are skipped.
+                        If Not hasError Then
+                            hasError = True
+                            If APIProvider = "Tiingo" Then
+                                APIProvider = "AlphaVantage"
+                                GoTo Reselect
+                            ElseIf APIProvider = "AlphaVantage" Then
+                                APIProvider = "Tiingo"
+                                GoTo Reselect
+                            End If
+                        End If
+                    End If
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                    Continue While
+                End Try
+                Try
+                    If String.IsNullOrWhiteSpace(ResponseText) OrElse ResponseText.Trim = "[]" Then Continue While
+                    ' Replies containing "Error" are skipped without waiting the delay.
+                    If ResponseText.Contains("Error") Then Continue While
+                    'Note: Most free APIs only return about 100 days of data.
+                    '      This impacts the number of data points for a 200-day moving average
+                    '      Historical reports (e.g. last week) can only go back as far as the first data point
+                    tempText.Clear()
+                    ' A missing property or a non-numeric value throws before anything is written,
+                    ' so the catch below reports it and this symbol's files stay as they were.
+                    Dim doc As JsonElement
+                    If APIProvider = "AlphaVantage" Then
+                        'Response: JSON
+                        '{
+                        '    "Meta Data": {
+                        '        "1. Information": "Daily Prices (open, high, low, close) and Volumes",
+                        '        "2. Symbol": "AMZN",
+                        '        "3. Last Refreshed": "2024-02-13",
+                        '        "4. Output Size": "Compact",
+                        '        "5. Time Zone": "US/Eastern"
+                        '    },
+                        '    "Time Series (Daily)": {
+                        '        "2024-02-13": {
+                        '            "1. open": "175.6900",
+                        '            "2. high": "177.8500",
+                        '            "3. low": "174.2000",
+                        '            "4. close": "176.5000",
+                        '            "5. volume": "53086928"
+                        '        },
+                        '        "2024-02-12": {
+                        '            "1. open": "174.9200",
+                        '            "2. high": "178.0800",
+                        '            "3. low": "174.8700",
+                        '            "4. close": "175.4500",
+                        '            "5. volume": "45315795"
+                        '        }, . . .
+                        '}
+                        doc = JsonDocument.Parse(ResponseText).RootElement
+                        Dim data As JsonElement = doc.GetProperty("Time Series (Daily)")
+
+                        ' Alpha Vantage lists days newest first, as in the sample above, so
+                        ' reversing writes the CSV in ascending date order.
+                        For Each p In data.EnumerateObject.Reverse
+                            dateString = p.Name
+                            doc = p.Value
+                            doc = doc.GetProperty("1. open")
+                            openPrice = doc.GetString
+                            doc = p.Value
+                            doc = doc.GetProperty("2. high")
+                            highPrice = doc.GetString
+                            doc = p.Value
+                            doc = doc.GetProperty("3. low")
+                            lowPrice = doc.GetString
+                            doc = p.Value
+                            doc = doc.GetProperty("4. close")
+                            closePrice = doc.GetString
+                            doc = p.Value
+                            doc = doc.GetProperty("5. volume")
+                            volume = doc.GetString
+
+                            ' dateString is already yyyy-MM-dd text; a format specifier has no
+                            ' effect on a string argument.
+                            tempText.AppendLine(String.Format("{0:yyyy-MM-dd},{1},{2},{3},{4},{5}", dateString, openPrice, highPrice, lowPrice, closePrice, volume))
+                        Next
+                        ' Clears the temp file so the append below starts empty and does not add
+                        ' to an earlier run.
+                        File.Delete(TmpFile)
+                    ElseIf APIProvider = "Tiingo" Then
+                        'Response: JSON
+                        Using jsonTest As JsonDocument = JsonDocument.Parse(ResponseText)
+                            doc = jsonTest.RootElement
+                            For Each record In doc.EnumerateArray
+                                doc = record.GetProperty("date")
+                                Dim recordDate As DateTime = DateTime.Parse(doc.GetString())
+                                doc = record.GetProperty("open")
+                                Dim openValue As Decimal = doc.GetDecimal
+                                doc = record.GetProperty("high")
+                                Dim highValue As Decimal = doc.GetDecimal
+                                doc = record.GetProperty("low")
+                                Dim lowValue As Decimal = doc.GetDecimal
+                                doc = record.GetProperty("close")
+                                Dim closeValue As Decimal = doc.GetDecimal
+                                doc = record.GetProperty("volume")
+                                Dim volumeValue As Long = doc.GetInt64
+                                tempText.AppendLine(String.Format("{0:yyyy-MM-dd},{1},{2},{3},{4},{5}", recordDate, openValue, highValue,
+                                         lowValue, closeValue, volumeValue))
+                            Next
+                            ' NewDataRequested is set True before the loop, so this always runs
+                            ' here.
+                            If NewDataRequested Then File.Delete(TmpFile)
+                        End Using
+                    End If
+                    ' One full row, e.g. "2024-02-13,1,1,1,1,1" plus CRLF, is 22 characters, so
+                    ' any parsed row passes and an empty result leaves the existing CSV untouched.
+                    If tempText.Length > 20 Then
+                        ' Data goes to the .tmp file first, and the .csv is replaced only after
+                        ' that write succeeds.
+                        If Not File.Exists(TmpFile) Then File.Create(TmpFile).Dispose()
+                        Using fileStream As New StreamWriter(TmpFile, True)
+                            fileStream.Write(tempText.ToString)
+                            tempText.Clear()
+                        End Using
+                        If File.Exists(newFile) Then
+                            File.Delete(newFile)
+                        End If
+                        File.Copy(TmpFile, newFile)
+                    End If
+                    ' Wait between requests to avoid throttling
+                    Await Task.Delay(delay)
+
+                Catch ex As Exception
+                    MsgBox("Download failed for " & symbl)
+
+                End Try
+            End While
+        End Using
+        TradingEngine.Cursor = Cursors.Default
+        frmLoading.Close()
+    End Function
+End Module
