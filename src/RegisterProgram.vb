@@ -4,7 +4,7 @@ Imports MailKit.Net.Smtp
 Imports MailKit.Security
 Imports MimeKit
 Public Class RegisterProgram
-    Public RootPath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & IO.Path.DirectorySeparatorChar & "TradingEngine" & "\"
+    Public RootPath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & System.IO.Path.DirectorySeparatorChar & "TradingEngine" & "\"
     Public ConfigPath As String = RootPath & "Config" & "\"
     Dim WithEvents Btn_Send As New Button
     Dim WithEvents Btn_Cancel As New Button
