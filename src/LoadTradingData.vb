@@ -5,6 +5,9 @@ Imports System.Text.Json
 Module LoadTradingData
     Public RootPath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & Path.DirectorySeparatorChar & "TradingEngine\"
     Public DataPath As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & Path.DirectorySeparatorChar & "StockTrader\Data\"
+    ' Base addresses of the price services; TIINGO_URL and ALPHAVANTAGE_URL point them elsewhere.
+    Public TiingoUrl As String = If(Environment.GetEnvironmentVariable("TIINGO_URL"), "https://api.tiingo.com")
+    Public AlphaVantageUrl As String = If(Environment.GetEnvironmentVariable("ALPHAVANTAGE_URL"), "https://www.alphavantage.co")
     ''' <summary>
     ''' Returns the ticker in the form the given provider expects. Unknown providers and Stooq get
     ''' it back only trimmed.
@@ -39,7 +42,6 @@ Module LoadTradingData
         If APIProvider = "" Then
             'If no API provider is selected, default to Tiingo
             TradingEngine.APIProvider = "Tiingo"
-            APIKey = "YOUR_TIINGO_API_KEY"
             APIProvider = TradingEngine.APIProvider
             TradingEngine.SaveConfig()
         End If
@@ -109,22 +111,20 @@ Module LoadTradingData
                 If fileInfo.Length = 0 Then
                     Continue While
                 End If
-' Each provider switch jumps back here to rebuild the key, delay and url for the same symbol
+' Each provider switch jumps back here to rebuild the delay and url, with the saved key, for the same symbol
 ' before requesting again.
 Reselect:
                 If APIProvider = "AlphaVantage" Then
-                    APIKey = "YOUR_ALPHAVANTAGE_API_KEY"
                     delay = 12000 'Alpha Vantage has a limit of 5 calls per minute for free API keys
-                    url = String.Format("https://www.alphavantage.co/query?function=TIME_SERIES_DAILY&symbol={0}&outputsize=compact&apikey={1}", tickr, APIKey)
+                    url = String.Format("{2}/query?function=TIME_SERIES_DAILY&symbol={0}&outputsize=compact&apikey={1}", tickr, APIKey, AlphaVantageUrl)
                 ElseIf APIProvider = "Tiingo" Then
                     ' This is a rolling window of 365 days ending today.
                     fromDate = DateTime.Today.AddDays(-365)
                     toDate = DateTime.Today
-                    APIKey = "YOUR_TIINGO_API_KEY"
                     ' This is 1.2 seconds between Tiingo requests.
                     delay = 1200
-                    url = String.Format("https://api.tiingo.com/tiingo/daily/{0}/prices?startDate={1:yyyy-MM-dd}&endDate={2:yyyy-MM-dd}&token={3}",
-                            tickr, fromDate, toDate, APIKey)
+                    url = String.Format("{4}/tiingo/daily/{0}/prices?startDate={1:yyyy-MM-dd}&endDate={2:yyyy-MM-dd}&token={3}",
+                            tickr, fromDate, toDate, APIKey, TiingoUrl)
                 End If
                 If String.IsNullOrWhiteSpace(url) Then
                     Continue While

@@ -24,18 +24,79 @@ Partial Class TradingEngine
     Private Sub InitializeComponent()
         components = New ComponentModel.Container()
         ToolStrip1 = New ToolStrip()
+        Btn_Portfolio = New ToolStripButton()
+        Btn_APIKey = New ToolStripButton()
+        Btn_LoadData = New ToolStripButton()
+        Grp_AddCompany = New GroupBox()
+        Cmb_Region = New ComboBox()
+        Cmb_Company = New ComboBox()
+        Btn_Confirm = New Button()
         Dgv_Portfolio = New DataGridView()
         Col_Company = New DataGridViewTextBoxColumn()
         Col_Ticker = New DataGridViewTextBoxColumn()
         CType(Dgv_Portfolio, ComponentModel.ISupportInitialize).BeginInit()
+        ToolStrip1.SuspendLayout()
+        Grp_AddCompany.SuspendLayout()
         SuspendLayout()
         ' 
         ' ToolStrip1
         ' 
+        ToolStrip1.Items.AddRange(New ToolStripItem() {Btn_Portfolio, Btn_APIKey, Btn_LoadData})
         ToolStrip1.Location = New Point(0, 0)
         ToolStrip1.Name = "ToolStrip1"
         ToolStrip1.Size = New Size(1584, 25)
         ToolStrip1.TabIndex = 0
+        ' 
+        ' Btn_Portfolio
+        ' 
+        Btn_Portfolio.Name = "Btn_Portfolio"
+        Btn_Portfolio.Text = "Share Portfolio"
+        ' 
+        ' Btn_APIKey
+        ' 
+        Btn_APIKey.Name = "Btn_APIKey"
+        Btn_APIKey.Text = "API Key"
+        ' 
+        ' Btn_LoadData
+        ' 
+        Btn_LoadData.Name = "Btn_LoadData"
+        Btn_LoadData.Text = "Load Data"
+        ' 
+        ' Grp_AddCompany
+        ' 
+        Grp_AddCompany.Controls.Add(Cmb_Region)
+        Grp_AddCompany.Controls.Add(Cmb_Company)
+        Grp_AddCompany.Controls.Add(Btn_Confirm)
+        Grp_AddCompany.Location = New Point(20, 60)
+        Grp_AddCompany.Name = "Grp_AddCompany"
+        Grp_AddCompany.Size = New Size(360, 130)
+        Grp_AddCompany.TabIndex = 2
+        Grp_AddCompany.Text = "Add a company: region, then company"
+        Grp_AddCompany.Visible = False
+        ' 
+        ' Cmb_Region
+        ' 
+        Cmb_Region.DropDownStyle = ComboBoxStyle.DropDownList
+        Cmb_Region.Location = New Point(10, 25)
+        Cmb_Region.Name = "Cmb_Region"
+        Cmb_Region.Size = New Size(100, 23)
+        Cmb_Region.TabIndex = 0
+        ' 
+        ' Cmb_Company
+        ' 
+        Cmb_Company.DropDownStyle = ComboBoxStyle.DropDownList
+        Cmb_Company.Location = New Point(120, 25)
+        Cmb_Company.Name = "Cmb_Company"
+        Cmb_Company.Size = New Size(230, 23)
+        Cmb_Company.TabIndex = 1
+        ' 
+        ' Btn_Confirm
+        ' 
+        Btn_Confirm.Location = New Point(120, 70)
+        Btn_Confirm.Name = "Btn_Confirm"
+        Btn_Confirm.Size = New Size(110, 30)
+        Btn_Confirm.TabIndex = 2
+        Btn_Confirm.Text = "Confirm"
         ' 
         ' Dgv_Portfolio
         ' 
@@ -68,12 +129,16 @@ Partial Class TradingEngine
         AutoScaleDimensions = New SizeF(7F, 15F)
         AutoScaleMode = AutoScaleMode.Font
         ClientSize = New Size(1584, 1000)
+        Controls.Add(Grp_AddCompany)
         Controls.Add(Dgv_Portfolio)
         Controls.Add(ToolStrip1)
         Name = "TradingEngine"
         StartPosition = FormStartPosition.CenterScreen
         Text = "Share Trading Engine"
         CType(Dgv_Portfolio, ComponentModel.ISupportInitialize).EndInit()
+        ToolStrip1.ResumeLayout(False)
+        ToolStrip1.PerformLayout()
+        Grp_AddCompany.ResumeLayout(False)
         ResumeLayout(False)
         PerformLayout()
     End Sub
@@ -82,4 +147,11 @@ Partial Class TradingEngine
     Friend WithEvents Dgv_Portfolio As DataGridView
     Friend WithEvents Col_Company As DataGridViewTextBoxColumn
     Friend WithEvents Col_Ticker As DataGridViewTextBoxColumn
+    Friend WithEvents Btn_Portfolio As ToolStripButton
+    Friend WithEvents Btn_APIKey As ToolStripButton
+    Friend WithEvents Btn_LoadData As ToolStripButton
+    Friend WithEvents Grp_AddCompany As GroupBox
+    Friend WithEvents Cmb_Region As ComboBox
+    Friend WithEvents Cmb_Company As ComboBox
+    Friend WithEvents Btn_Confirm As Button
 End Class

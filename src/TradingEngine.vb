@@ -54,6 +54,49 @@ Public Class TradingEngine
         File.WriteAllLines(ConfigFile, lines)
     End Sub
 
+    ''' <summary>
+    ''' Share Portfolio: shows the region and company lists; Confirm adds the picked company.
+    ''' </summary>
+    Private Sub Btn_Portfolio_Click(sender As Object, e As EventArgs) Handles Btn_Portfolio.Click
+        Cmb_Region.DataSource = Markets.Keys.ToList()
+        Grp_AddCompany.Visible = True
+        Grp_AddCompany.BringToFront()
+    End Sub
+
+    Private Sub Cmb_Region_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Cmb_Region.SelectedIndexChanged
+        Cmb_Company.DataSource = Markets(Cmb_Region.Text).Item1.Keys.ToList()
+    End Sub
+
+    ''' <summary>
+    ''' On Yes the holding joins the portfolio and gets a data file holding only the header line,
+    ''' which ProcessQueue needs before it downloads the prices.
+    ''' </summary>
+    Private Sub Btn_Confirm_Click(sender As Object, e As EventArgs) Handles Btn_Confirm.Click
+        Dim company As String = Cmb_Company.Text
+        If MsgBox("Add " & company & " to the Portfolio?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Share Portfolio") = MsgBoxResult.Yes AndAlso company <> "" Then
+            MyPortfolio.Add(company & "," & Markets(Cmb_Region.Text).Item1(company))
+            ShowPortfolio()
+            SaveConfig()
+            Dim dataFile As String = Path.Combine(DataPath, company & ".csv")
+            CheckFolderExists(dataFile)
+            File.WriteAllText(dataFile, "Date,Open,High,Low,Close,Volume" & vbCrLf)
+        End If
+        Grp_AddCompany.Visible = False
+    End Sub
+
+    Private Sub Btn_APIKey_Click(sender As Object, e As EventArgs) Handles Btn_APIKey.Click
+        If APIProvider = "AlphaVantage" Then
+            Form2.GetAccessKey("https://www.alphavantage.co/support/#api-key")
+        Else
+            Form2.GetAccessKey("https://www.tiingo.com/account/api/token")
+        End If
+        Form2.Show()
+    End Sub
+
+    Private Async Sub Btn_LoadData_Click(sender As Object, e As EventArgs) Handles Btn_LoadData.Click
+        Await ProcessQueue()
+    End Sub
+
     Public Sub ShowPortfolio()
         Dgv_Portfolio.Rows.Clear()
         For Each holding In MyPortfolio

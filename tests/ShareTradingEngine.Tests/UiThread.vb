@@ -47,7 +47,32 @@ Public Module UiThread
         done.Task.GetAwaiter.GetResult()
     End Sub
 
+    ''' <summary>
+    ''' Starts from no saved settings, data or registration, with the main window loaded anew.
+    ''' </summary>
+    Public Sub Fresh()
+        For Each folder In {RootPath, DataPath}
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Next
+        Reopen()
+    End Sub
+
+    ''' <summary>Disposes the main window's default instance and shows a new one, which loads again.</summary>
+    Public Sub Reopen()
+        Global.ShareTradingEngine.My.MyProject.Forms.TradingEngine = Nothing
+        Main.Show()
+    End Sub
+
+    Public Async Function WaitFor(condition As Func(Of Boolean)) As Task
+        For i = 1 To 600
+            If condition() Then Return
+            Await Task.Delay(50)
+        Next
+        Throw New TimeoutException("condition not met")
+    End Function
+
     ''' <summary>Queues the answers for the next message boxes the program opens.</summary>
+
     Public Sub Answer(ParamArray results As DialogResult())
         For Each r In results
             Answers.Enqueue(r)
@@ -57,7 +82,8 @@ Public Module UiThread
     Private Sub AnswerMessageBox(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms
             If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible AndAlso f.DialogResult = DialogResult.None Then
-                Shown.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                ' Mono's MessageBoxForm keeps the message in msgbox_text.
+                Shown.Add(f.Text & ": " & CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
                 f.DialogResult = If(Answers.Count > 0, Answers.Dequeue, DialogResult.OK)
                 Exit Sub
             End If
