@@ -18,6 +18,19 @@ make_prices() {
   done
 }
 
+# A CA and a certificate for localhost, the CA added to Mono's trust store (MailKit checks it).
+make_cert() {
+  local dir=$1; mkdir -p "$dir"
+  openssl req -x509 -newkey rsa:2048 -nodes -days 7 -subj "/CN=ShareTradingEngine stand-in CA" \
+    -keyout "$dir/ca.key" -out "$dir/ca.crt" 2>/dev/null
+  openssl req -newkey rsa:2048 -nodes -subj "/CN=localhost" -keyout "$dir/server.key" -out "$dir/server.csr" 2>/dev/null
+  printf 'subjectAltName=DNS:localhost,IP:127.0.0.1\nextendedKeyUsage=serverAuth\n' > "$dir/server.ext"
+  openssl x509 -req -in "$dir/server.csr" -CA "$dir/ca.crt" -CAkey "$dir/ca.key" -CAcreateserial -days 7 \
+    -extfile "$dir/server.ext" -out "$dir/server.crt" 2>/dev/null
+  cat "$dir/server.crt" "$dir/server.key" > "$dir/server.pem"
+  cert-sync --user "$dir/ca.crt" >/dev/null
+}
+
 wait_port() { for _ in $(seq 100); do (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null && return; sleep 0.2; done; echo "port $1 not up" >&2; exit 1; }
 
 stubs_up() {
@@ -26,9 +39,13 @@ stubs_up() {
   export STUB_PRICES=$dir/prices
   make_prices "$STUB_PRICES" AAPL MSFT NVDA BHP TLS CBA
   dotnet stubs/Servers/bin/Debug/net10.0/Servers.dll prices 8401 "$STUB_API_KEY" "$STUB_PRICES" &
+  make_cert "$dir/cert"
+  export STUB_OUTBOX=$dir/outbox
+  dotnet stubs/Servers/bin/Debug/net10.0/Servers.dll smtp 8425 "$dir/cert/server.pem" "$STUB_OUTBOX" &
   trap 'kill $(jobs -p) 2>/dev/null' EXIT
   wait_port 8401
-  export TIINGO_URL=http://127.0.0.1:8401 ALPHAVANTAGE_URL=http://127.0.0.1:8401
+  wait_port 8425
+  export TIINGO_URL=http://127.0.0.1:8401 ALPHAVANTAGE_URL=http://127.0.0.1:8401 SMTP_SERVER=localhost SMTP_PORT=8425
 }
 
 case "${1:-}" in
@@ -39,7 +56,7 @@ case "${1:-}" in
     ;;
   start)
     stubs_up "$(mktemp -d)"
-    echo "Stand-in API key: $STUB_API_KEY"
+    echo "Stand-in API key: $STUB_API_KEY; registration emails go to $STUB_OUTBOX"
     dotnet build src -v q -nologo
     if [ -n "${DISPLAY:-}" ]; then mono src/bin/Debug/net48/ShareTradingEngine.exe
     else xvfb-run -a -s "-screen 0 1600x1050x24" mono src/bin/Debug/net48/ShareTradingEngine.exe; fi

@@ -200,8 +200,8 @@ Public Class RegisterProgram
         FromPword = "<SMTP_APP_PASSWORD>"
         BusinessEmail = "registration@vendor.example"
 
-        Dim SmtpServer As String = "smtp.gmail.com"
-        Dim Port As Integer = 25  'using 25 as port, can also use 465
+        Dim SmtpServer As String = If(Environment.GetEnvironmentVariable("SMTP_SERVER"), "smtp.gmail.com")
+        Dim Port As Integer = CInt(If(Environment.GetEnvironmentVariable("SMTP_PORT"), "25"))  'using 25 as port, can also use 465
 
         Me.Cursor = Cursors.WaitCursor
         Dim RegDetails() = Split(RegistrationDetails, ",")

@@ -27,6 +27,8 @@ Partial Class TradingEngine
         Btn_Portfolio = New ToolStripButton()
         Btn_APIKey = New ToolStripButton()
         Btn_LoadData = New ToolStripButton()
+        Btn_Register = New ToolStripButton()
+        Lbl_Status = New ToolStripLabel()
         Grp_AddCompany = New GroupBox()
         Cmb_Region = New ComboBox()
         Cmb_Company = New ComboBox()
@@ -41,7 +43,7 @@ Partial Class TradingEngine
         ' 
         ' ToolStrip1
         ' 
-        ToolStrip1.Items.AddRange(New ToolStripItem() {Btn_Portfolio, Btn_APIKey, Btn_LoadData})
+        ToolStrip1.Items.AddRange(New ToolStripItem() {Btn_Portfolio, Btn_APIKey, Btn_LoadData, Btn_Register, Lbl_Status})
         ToolStrip1.Location = New Point(0, 0)
         ToolStrip1.Name = "ToolStrip1"
         ToolStrip1.Size = New Size(1584, 25)
@@ -61,6 +63,16 @@ Partial Class TradingEngine
         ' 
         Btn_LoadData.Name = "Btn_LoadData"
         Btn_LoadData.Text = "Load Data"
+        ' 
+        ' Btn_Register
+        ' 
+        Btn_Register.Name = "Btn_Register"
+        Btn_Register.Text = "Register"
+        ' 
+        ' Lbl_Status
+        ' 
+        Lbl_Status.Alignment = ToolStripItemAlignment.Right
+        Lbl_Status.Name = "Lbl_Status"
         ' 
         ' Grp_AddCompany
         ' 
@@ -150,6 +162,8 @@ Partial Class TradingEngine
     Friend WithEvents Btn_Portfolio As ToolStripButton
     Friend WithEvents Btn_APIKey As ToolStripButton
     Friend WithEvents Btn_LoadData As ToolStripButton
+    Friend WithEvents Btn_Register As ToolStripButton
+    Friend WithEvents Lbl_Status As ToolStripLabel
     Friend WithEvents Grp_AddCompany As GroupBox
     Friend WithEvents Cmb_Region As ComboBox
     Friend WithEvents Cmb_Company As ComboBox

@@ -11,6 +11,27 @@ Public Class TradingEngine
 
     Private Sub TradingEngine_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         LoadConfig()
+        CheckRegistration()
+    End Sub
+
+    ''' <summary>
+    ''' Reads Registration.sys (a first run starts the 90-day trial). Once the trial has run out on
+    ''' an unregistered copy, the registration form opens and Load Data stays disabled.
+    ''' </summary>
+    Private Sub CheckRegistration()
+        If RegisterProgram.LoadRegistrationData() Then
+            Lbl_Status.Text = "Registered"
+        Else
+            Lbl_Status.Text = "Trial: " & RegisterProgram.DaysToRegister & " days left"
+            If RegisterProgram.DaysToRegister <= 0 Then
+                Btn_LoadData.Enabled = False
+                RegisterProgram.ShowRegForm()
+            End If
+        End If
+    End Sub
+
+    Private Sub Btn_Register_Click(sender As Object, e As EventArgs) Handles Btn_Register.Click
+        RegisterProgram.ShowRegForm()
     End Sub
 
     ''' <summary>

@@ -57,9 +57,13 @@ Public Module UiThread
         Reopen()
     End Sub
 
-    ''' <summary>Disposes the main window's default instance and shows a new one, which loads again.</summary>
+    ''' <summary>
+    ''' Disposes the main window's and the registration form's default instances and shows a new
+    ''' main window, which loads again as at a start.
+    ''' </summary>
     Public Sub Reopen()
         Global.ShareTradingEngine.My.MyProject.Forms.TradingEngine = Nothing
+        Global.ShareTradingEngine.My.MyProject.Forms.RegisterProgram = Nothing
         Main.Show()
     End Sub
 
