@@ -4,6 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+export TZDIR="$PWD/stubs/zoneinfo"   # Windows time-zone ids for IsMarketClosed
 export STUB_API_KEY=${STUB_API_KEY:-stub-key}
 
 # Made-up daily prices (weekdays, 400 days up to today) for a few tickers of Markets.
@@ -18,10 +19,11 @@ make_prices() {
   done
 }
 
-# A CA and a certificate for localhost, the CA added to Mono's trust store (MailKit checks it).
+# A CA (its own name each run, so the trust store never holds two of one name) and a certificate
+# for localhost; the CA is added to Mono's trust store (MailKit checks the certificate).
 make_cert() {
   local dir=$1; mkdir -p "$dir"
-  openssl req -x509 -newkey rsa:2048 -nodes -days 7 -subj "/CN=ShareTradingEngine stand-in CA" \
+  openssl req -x509 -newkey rsa:2048 -nodes -days 7 -subj "/CN=ShareTradingEngine stand-in CA $(date +%s%N)" \
     -keyout "$dir/ca.key" -out "$dir/ca.crt" 2>/dev/null
   openssl req -newkey rsa:2048 -nodes -subj "/CN=localhost" -keyout "$dir/server.key" -out "$dir/server.csr" 2>/dev/null
   printf 'subjectAltName=DNS:localhost,IP:127.0.0.1\nextendedKeyUsage=serverAuth\n' > "$dir/server.ext"

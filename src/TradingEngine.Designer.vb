@@ -29,6 +29,9 @@ Partial Class TradingEngine
         Btn_LoadData = New ToolStripButton()
         Btn_Register = New ToolStripButton()
         Lbl_Status = New ToolStripLabel()
+        Btn_Help = New ToolStripDropDownButton()
+        Btn_Exit = New ToolStripButton()
+        Txt_Panel = New TextBox()
         Grp_AddCompany = New GroupBox()
         Cmb_Region = New ComboBox()
         Cmb_Company = New ComboBox()
@@ -43,7 +46,7 @@ Partial Class TradingEngine
         ' 
         ' ToolStrip1
         ' 
-        ToolStrip1.Items.AddRange(New ToolStripItem() {Btn_Portfolio, Btn_APIKey, Btn_LoadData, Btn_Register, Lbl_Status})
+        ToolStrip1.Items.AddRange(New ToolStripItem() {Btn_Portfolio, Btn_APIKey, Btn_LoadData, Btn_Register, Btn_Help, Btn_Exit, Lbl_Status})
         ToolStrip1.Location = New Point(0, 0)
         ToolStrip1.Name = "ToolStrip1"
         ToolStrip1.Size = New Size(1584, 25)
@@ -73,6 +76,27 @@ Partial Class TradingEngine
         ' 
         Lbl_Status.Alignment = ToolStripItemAlignment.Right
         Lbl_Status.Name = "Lbl_Status"
+        ' 
+        ' Btn_Help
+        ' 
+        Btn_Help.Name = "Btn_Help"
+        Btn_Help.Text = "Help"
+        ' 
+        ' Btn_Exit
+        ' 
+        Btn_Exit.Name = "Btn_Exit"
+        Btn_Exit.Text = "Exit"
+        ' 
+        ' Txt_Panel
+        ' 
+        Txt_Panel.Anchor = AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+        Txt_Panel.Location = New Point(400, 670)
+        Txt_Panel.Multiline = True
+        Txt_Panel.Name = "Txt_Panel"
+        Txt_Panel.ReadOnly = True
+        Txt_Panel.ScrollBars = ScrollBars.Vertical
+        Txt_Panel.Size = New Size(1174, 315)
+        Txt_Panel.TabIndex = 3
         ' 
         ' Grp_AddCompany
         ' 
@@ -141,6 +165,7 @@ Partial Class TradingEngine
         AutoScaleDimensions = New SizeF(7F, 15F)
         AutoScaleMode = AutoScaleMode.Font
         ClientSize = New Size(1584, 1000)
+        Controls.Add(Txt_Panel)
         Controls.Add(Grp_AddCompany)
         Controls.Add(Dgv_Portfolio)
         Controls.Add(ToolStrip1)
@@ -164,6 +189,9 @@ Partial Class TradingEngine
     Friend WithEvents Btn_LoadData As ToolStripButton
     Friend WithEvents Btn_Register As ToolStripButton
     Friend WithEvents Lbl_Status As ToolStripLabel
+    Friend WithEvents Btn_Help As ToolStripDropDownButton
+    Friend WithEvents Btn_Exit As ToolStripButton
+    Friend WithEvents Txt_Panel As TextBox
     Friend WithEvents Grp_AddCompany As GroupBox
     Friend WithEvents Cmb_Region As ComboBox
     Friend WithEvents Cmb_Company As ComboBox

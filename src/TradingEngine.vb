@@ -1,5 +1,3 @@
-Imports System.IO
-
 Public Class TradingEngine
     Public APIKey As String = ""
     Public APIProvider As String = ""
@@ -10,24 +8,35 @@ Public Class TradingEngine
     Public ConfigFile As String = RootPath & "Config\TradingEngine.sys"
 
     Private Sub TradingEngine_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        AutoScaleFormToScreen(Me)
+        Txt_Panel.Text = Txt_Panel4Text
+        For Each helpText In GetType(Text_Files).GetMethods(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.DeclaredOnly)
+            Btn_Help.DropDownItems.Add(helpText.Name, Nothing, Sub() Txt_Panel.Text = helpText.Invoke(Nothing, Nothing))
+        Next
+        ToolStrip1.Items.Add(CreateSpacer("Right"))
         LoadConfig()
-        CheckRegistration()
+        Lbl_Status.Text = CheckRegistration() &
+            " · US market " & If(IsMarketClosed("USA"), "closed", "open") &
+            " · AU market " & If(IsMarketClosed("Australia"), "closed", "open")
     End Sub
 
     ''' <summary>
-    ''' Reads Registration.sys (a first run starts the 90-day trial). Once the trial has run out on
-    ''' an unregistered copy, the registration form opens and Load Data stays disabled.
+    ''' Reads Registration.sys (a first run starts the 90-day trial) and returns the status to show.
+    ''' Once the trial has run out on an unregistered copy, the registration form opens and Load
+    ''' Data stays disabled.
     ''' </summary>
-    Private Sub CheckRegistration()
-        If RegisterProgram.LoadRegistrationData() Then
-            Lbl_Status.Text = "Registered"
-        Else
-            Lbl_Status.Text = "Trial: " & RegisterProgram.DaysToRegister & " days left"
-            If RegisterProgram.DaysToRegister <= 0 Then
-                Btn_LoadData.Enabled = False
-                RegisterProgram.ShowRegForm()
-            End If
+    Private Function CheckRegistration() As String
+        If RegisterProgram.LoadRegistrationData() Then Return "Registered"
+        If RegisterProgram.DaysToRegister <= 0 Then
+            Btn_LoadData.Enabled = False
+            RegisterProgram.ShowRegForm()
         End If
+        Return "Trial: " & RegisterProgram.DaysToRegister & " days left"
+    End Function
+
+    Private Sub Btn_Exit_Click(sender As Object, e As EventArgs) Handles Btn_Exit.Click
+        SaveConfig()
+        Close()
     End Sub
 
     Private Sub Btn_Register_Click(sender As Object, e As EventArgs) Handles Btn_Register.Click

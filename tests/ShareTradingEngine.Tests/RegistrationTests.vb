@@ -22,7 +22,7 @@ Public Class RegistrationTests
     Public Sub FirstRunStartsA90DayTrial()
         UiThread.Run(Async Function()
                          Fresh()
-                         Assert.Equal("Trial: 90 days left", Main.Lbl_Status.Text)
+                         Assert.StartsWith("Trial: 90 days left ·", Main.Lbl_Status.Text)
                          Assert.StartsWith("Trial,", File.ReadAllText(Registration.RegistrationPath))
                          Assert.True(Main.Btn_LoadData.Enabled)
                          Await Task.CompletedTask
@@ -60,7 +60,7 @@ Public Class RegistrationTests
                          Assert.Contains(mails, Function(m) m.Contains("To: registration@vendor.example"))
                          Assert.All(mails, Sub(m) Assert.Contains("Registration Key: " & key, m))
                          Reopen()
-                         Assert.Equal("Registered", Main.Lbl_Status.Text)
+                         Assert.StartsWith("Registered ·", Main.Lbl_Status.Text)
                          Await Task.CompletedTask
                      End Function)
     End Sub
