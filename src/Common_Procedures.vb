@@ -436,8 +436,7 @@ Module Common_Procedures
 
         Return count
     End Function
-    Public Sub Set_lable_Format()
-        Dim MyChart As Chart
+    Public Sub Set_lable_Format(MyChart As Chart)
         Dim SerieName, areaname As String
         Dim Series As Series
         Dim ChartArea As ChartArea

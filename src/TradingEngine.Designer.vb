@@ -32,6 +32,10 @@ Partial Class TradingEngine
         Btn_Help = New ToolStripDropDownButton()
         Btn_Exit = New ToolStripButton()
         Txt_Panel = New TextBox()
+        Chart1 = New DataVisualization.Charting.Chart()
+        Chk_Buy = New CheckBox()
+        Chk_MAS = New CheckBox()
+        ToolTip1 = New ToolTip(components)
         Grp_AddCompany = New GroupBox()
         Cmb_Region = New ComboBox()
         Cmb_Company = New ComboBox()
@@ -97,6 +101,38 @@ Partial Class TradingEngine
         Txt_Panel.ScrollBars = ScrollBars.Vertical
         Txt_Panel.Size = New Size(1174, 315)
         Txt_Panel.TabIndex = 3
+        ' 
+        ' Chart1
+        ' 
+        Chart1.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
+        Chart1.Location = New Point(400, 60)
+        Chart1.Name = "Chart1"
+        Chart1.Size = New Size(1174, 600)
+        Chart1.TabIndex = 4
+        ' 
+        ' Chk_Buy
+        ' 
+        Chk_Buy.AutoSize = True
+        Chk_Buy.Checked = True
+        Chk_Buy.CheckState = CheckState.Checked
+        Chk_Buy.Location = New Point(400, 33)
+        Chk_Buy.Name = "Chk_Buy"
+        Chk_Buy.TabIndex = 5
+        Chk_Buy.Text = "Buy/Sell"
+        ' 
+        ' Chk_MAS
+        ' 
+        Chk_MAS.AutoSize = True
+        Chk_MAS.Checked = True
+        Chk_MAS.CheckState = CheckState.Checked
+        Chk_MAS.Location = New Point(500, 33)
+        Chk_MAS.Name = "Chk_MAS"
+        Chk_MAS.TabIndex = 6
+        Chk_MAS.Text = "MAS"
+        ' 
+        ' ToolTip1
+        ' 
+        ToolTip1.OwnerDraw = True
         ' 
         ' Grp_AddCompany
         ' 
@@ -165,6 +201,9 @@ Partial Class TradingEngine
         AutoScaleDimensions = New SizeF(7F, 15F)
         AutoScaleMode = AutoScaleMode.Font
         ClientSize = New Size(1584, 1000)
+        Controls.Add(Chk_MAS)
+        Controls.Add(Chk_Buy)
+        Controls.Add(Chart1)
         Controls.Add(Txt_Panel)
         Controls.Add(Grp_AddCompany)
         Controls.Add(Dgv_Portfolio)
@@ -192,6 +231,10 @@ Partial Class TradingEngine
     Friend WithEvents Btn_Help As ToolStripDropDownButton
     Friend WithEvents Btn_Exit As ToolStripButton
     Friend WithEvents Txt_Panel As TextBox
+    Friend WithEvents Chart1 As DataVisualization.Charting.Chart
+    Friend WithEvents Chk_Buy As CheckBox
+    Friend WithEvents Chk_MAS As CheckBox
+    Friend WithEvents ToolTip1 As ToolTip
     Friend WithEvents Grp_AddCompany As GroupBox
     Friend WithEvents Cmb_Region As ComboBox
     Friend WithEvents Cmb_Company As ComboBox
