@@ -76,7 +76,6 @@ Public Module UiThread
     End Function
 
     ''' <summary>Queues the answers for the next message boxes the program opens.</summary>
-
     Public Sub Answer(ParamArray results As DialogResult())
         For Each r In results
             Answers.Enqueue(r)
