@@ -53,6 +53,7 @@ stubs_up() {
 case "${1:-}" in
   test)
     export XDG_DATA_HOME=$(mktemp -d)
+    export TZ=/usr/share/zoneinfo/America/New_York   # west of UTC; a full path, as TZDIR is stubs/zoneinfo
     stubs_up "$XDG_DATA_HOME/stubs"
     xvfb-run -a -s "-screen 0 1600x1050x24" dotnet test tests/ShareTradingEngine.Tests
     ;;

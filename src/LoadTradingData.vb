@@ -242,7 +242,7 @@ Reselect:
                             doc = jsonTest.RootElement
                             For Each record In doc.EnumerateArray
                                 doc = record.GetProperty("date")
-                                Dim recordDate As DateTime = DateTime.Parse(doc.GetString())
+                                Dim recordDate As DateTime = DateTime.Parse(doc.GetString(), Nothing, Globalization.DateTimeStyles.AdjustToUniversal)
                                 doc = record.GetProperty("open")
                                 Dim openValue As Decimal = doc.GetDecimal
                                 doc = record.GetProperty("high")
