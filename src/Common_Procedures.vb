@@ -25,7 +25,7 @@ Module Common_Procedures
     {"NVIDIA", "NVDA.us"},
     {"Tesco", "TSCO"},
     {"Auckland Airport", "AIA.nz"},
-    {"Air New Zealand", " AIR.nz"},
+    {"Air New Zealand", "AIR.nz"},
     {"BHP Group", "BHP.ax"},
     {"Rio Tinto", "RIO.ax"},
     {"Telstra", "TLS.ax"},
@@ -55,8 +55,8 @@ Module Common_Procedures
 }
     Public NZcompanies As New Dictionary(Of String, String) From {
     {"Auckland Airport", "AIA.nz"},
-    {"Air New Zealand", " AIR.nz"},
-    {"Meridian Energy", " MEL.nz"}
+    {"Air New Zealand", "AIR.nz"},
+    {"Meridian Energy", "MEL.nz"}
 }
     Public AUScompanies As New Dictionary(Of String, String) From {
     {"Commonwealth Bank", "CBA.ax"},
@@ -344,8 +344,8 @@ Module Common_Procedures
     ''' three strip branches do the same work.
     ''' </summary>
     Private Sub ScaleAllFonts(parent As Control, scale As Single)
-        ' Resize the control itself
-        ResizeFont(parent, scale)
+        ' Resize the control itself; strips and grids are resized once in their branches below
+        If Not (TypeOf parent Is ToolStrip OrElse TypeOf parent Is DataGridView) Then ResizeFont(parent, scale)
 
         ' Special handling for ToolStrips and their items
         If TypeOf parent Is MenuStrip Then
@@ -360,9 +360,9 @@ Module Common_Procedures
             Dim dgv As DataGridView = CType(parent, DataGridView)
             ResizeFont(dgv, scale)
 
-            ' Scale row + column headers
-            dgv.ColumnHeadersDefaultCellStyle.Font = New Font(dgv.Font.FontFamily, dgv.Font.Size * scale, dgv.Font.Style)
-            dgv.RowHeadersDefaultCellStyle.Font = New Font(dgv.Font.FontFamily, dgv.Font.Size * scale, dgv.Font.Style)
+            ' Row + column headers take the grid's scaled font
+            dgv.ColumnHeadersDefaultCellStyle.Font = New Font(dgv.Font.FontFamily, dgv.Font.Size, dgv.Font.Style)
+            dgv.RowHeadersDefaultCellStyle.Font = New Font(dgv.Font.FontFamily, dgv.Font.Size, dgv.Font.Style)
         End If
 
         ' Recurse into child controls
@@ -384,8 +384,9 @@ Module Common_Procedures
     ''' rounded, unlike in ResizeFont.
     ''' </summary>
     Private Sub ResizeToolStripItem(item As ToolStripItem, scale As Single)
-        ' Scale the item’s font
-        item.Font = New Font(item.Font.FontFamily, item.Font.Size * scale, item.Font.Style)
+        ' Scale the item’s font, unless it is the strip's or menu's font, which is already scaled
+        Dim inheritedFont As Font = If(item.OwnerItem IsNot Nothing, item.OwnerItem.Font, item.Owner.Font)
+        If Not item.Font.Equals(inheritedFont) Then item.Font = New Font(item.Font.FontFamily, item.Font.Size * scale, item.Font.Style)
 
         ' If it’s a dropdown, scale its children too
         If TypeOf item Is ToolStripDropDownItem Then
@@ -402,6 +403,8 @@ Module Common_Procedures
     ''' constructor throw.
     ''' </summary>
     Private Sub ResizeFont(ctrl As Control, scale As Single)
+        ' A font inherited from the parent is already scaled with it.
+        If ctrl.Parent IsNot Nothing AndAlso ctrl.Font.Equals(ctrl.Parent.Font) Then Exit Sub
         Dim newSize As Single = CSng(Math.Round(ctrl.Font.Size * scale, 1))
         ctrl.Font = New Font(ctrl.Font.FontFamily, newSize, ctrl.Font.Style)
     End Sub

@@ -108,7 +108,7 @@ Module LoadTradingData
                 ' skip symbols whose data file is empty
                 Dim fileInfo As New FileInfo(newFile)
                 ' A zero-length CSV marks a holding that is not refreshed.
-                If fileInfo.Length = 0 Then
+                If fileInfo.Exists AndAlso fileInfo.Length = 0 Then
                     Continue While
                 End If
 ' Each provider switch jumps back here to rebuild the delay and url, with the saved key, for the same symbol
@@ -253,7 +253,7 @@ Reselect:
                                 Dim closeValue As Decimal = doc.GetDecimal
                                 doc = record.GetProperty("volume")
                                 Dim volumeValue As Long = doc.GetInt64
-                                tempText.AppendLine(String.Format("{0:yyyy-MM-dd},{1},{2},{3},{4},{5}", recordDate, openValue, highValue,
+                                tempText.AppendLine(String.Format(Globalization.CultureInfo.InvariantCulture, "{0:yyyy-MM-dd},{1},{2},{3},{4},{5}", recordDate, openValue, highValue,
                                          lowValue, closeValue, volumeValue))
                             Next
                             ' NewDataRequested is set True before the loop, so this always runs

@@ -18,12 +18,18 @@ Public Class PortfolioTests
                          Assert.Equal("Telstra", Main.Dgv_Portfolio.Rows(0).Cells(0).Value)
                          Assert.Contains("Portfolio=Telstra,TLS.ax", File.ReadAllLines(Main.ConfigFile))
                          Assert.Equal({"Date,Open,High,Low,Close,Volume"}, File.ReadAllLines(DataFile("Telstra")))
+                         Main.Btn_Portfolio.PerformClick()
+                         Main.Cmb_Region.SelectedItem = "NZ"
+                         Main.Cmb_Company.SelectedItem = "Air New Zealand"
+                         Answer(DialogResult.Yes)
+                         Main.Btn_Confirm.PerformClick()
+                         Assert.Equal("AIR.nz", Main.Dgv_Portfolio.Rows(1).Cells(1).Value)
                          ' A region with no companies: confirming adds nothing.
                          Main.Btn_Portfolio.PerformClick()
                          Main.Cmb_Region.SelectedItem = "CAN"
                          Answer(DialogResult.Yes)
                          Main.Btn_Confirm.PerformClick()
-                         Assert.Single(Main.MyPortfolio)
+                         Assert.Equal(2, Main.MyPortfolio.Count)
                          Await Task.CompletedTask
                      End Function)
     End Sub
@@ -65,6 +71,18 @@ Public Class PortfolioTests
                          Assert.Equal(expected, File.ReadAllLines(DataFile("Apple")))
                          Assert.Equal({"Date,Open,High,Low,Close,Volume"}, File.ReadAllLines(DataFile("Tesla")))
                          Assert.Equal("Tiingo", Main.APIProvider)
+                         ' A holding whose data file is gone is fetched again, with points as decimal
+                         ' separators under a culture that writes commas.
+                         File.Delete(DataFile("Apple"))
+                         Dim culture = Thread.CurrentThread.CurrentCulture
+                         Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                         Try
+                             Main.Btn_LoadData.PerformClick()
+                             Await WaitFor(Function() Main.Cursor Is Cursors.Default)
+                         Finally
+                             Thread.CurrentThread.CurrentCulture = culture
+                         End Try
+                         Assert.Equal(expected, File.ReadAllLines(DataFile("Apple")))
                      End Function)
     End Sub
 
