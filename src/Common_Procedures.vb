@@ -412,18 +412,18 @@ Module Common_Procedures
     ''' <summary>
     ''' Expects a path that ends in a file name; everything from the last backslash is dropped
     ''' before the folder is created. Example: "C:\Data\prices.csv" checks "C:\Data", and so does
-    ''' "C:\Data\". An empty string does nothing.
+    ''' "C:\Data\". An empty string or a bare file name does nothing.
     ''' </summary>
     Public Sub CheckFolderExists(FolderName As String)
         Dim n As Integer
         If FolderName = "" Then Exit Sub
-        For n = Len(FolderName) To 0 Step -1
+        For n = Len(FolderName) To 1 Step -1
             If Mid(FolderName, n, 1) = "\" Then
                 FolderName = Mid(FolderName, 1, n - 1)
                 Exit For
             End If
         Next
-        If Not Directory.Exists(FolderName) Then MkDir(FolderName)
+        If n > 0 AndAlso Not Directory.Exists(FolderName) Then MkDir(FolderName)
 
     End Sub
     ''' <summary>
@@ -548,7 +548,7 @@ Module Common_Procedures
                 Area.AxisY.MajorTickMark.Enabled = True
                 Area.AxisY.TitleFont = New Font("Arial", 12, FontStyle.Bold)
                 Area.AxisX.TitleFont = New Font("Arial", 12, FontStyle.Bold)
-                If MyChart.ChartAreas.IndexOf("RbArea1") > 0 Then
+                If MyChart.ChartAreas.IndexOf("RbArea1") >= 0 Then
                     Dim r1axisX As Axis = MyChart.ChartAreas("RbArea1").AxisX
                     r1axisX.ScaleView.Size = Double.NaN
                     r1axisX.ScaleView.Position = Double.NaN
@@ -556,7 +556,7 @@ Module Common_Procedures
                     r1axisX.Maximum = Double.NaN
                     r1axisX.IntervalAutoMode = IntervalAutoMode.VariableCount
                 End If
-                If MyChart.ChartAreas.IndexOf("RbArea2") > 0 Then
+                If MyChart.ChartAreas.IndexOf("RbArea2") >= 0 Then
                     Dim r1axisX As Axis = MyChart.ChartAreas("RbArea2").AxisX
                     r1axisX.ScaleView.Size = Double.NaN
                     r1axisX.ScaleView.Position = Double.NaN
@@ -844,6 +844,7 @@ Module Common_Procedures
 
         ' Draw text.
         e.Graphics.DrawString(e.ToolTipText, myFont, Brushes.White, e.Bounds)
+        myFont.Dispose()
     End Sub
 
     Public Function CountSeries_InArea(chart As Chart, areaName As String) As Integer

@@ -87,7 +87,7 @@ Public Class Form2
     End Sub
 
     Public Sub txt_APIKey_Changed(sender As Object, e As EventArgs)
-        Btn_Save.Enabled = True
+        Btn_Save.Enabled = txt_APIKey.Text <> ""
         Btn_Save.Focus()
     End Sub
 

@@ -733,7 +733,7 @@ vbCrLf
                   "Risk no more than 1–2% of total portfolio value per trade." & vbCrLf & vbCrLf &
                   "Example:" & vbCrLf &
                   "Portfolio = $100,000" & vbCrLf &
-                  "Maximum risk per trade = $1, 0–$2, 0" & vbCrLf &
+                  "Maximum risk per trade = $1,000–$2,000" & vbCrLf &
                   "This prevents one bad trade from causing serious damage." & vbCrLf & vbCrLf &
                   "3. Always Use Stop Losses" & vbCrLf & vbCrLf &
                   "Conservative traders define the exit before entering." & vbCrLf & vbCrLf &
