@@ -2,11 +2,6 @@ Imports System.Drawing.Drawing2D
 Imports System.IO
 Imports System.Windows.Forms
 Imports System.Windows.Forms.DataVisualization.Charting
-Imports ChartDashStyle = System.Windows.Forms.DataVisualization.Charting.ChartDashStyle
-Imports IntervalAutoMode = System.Windows.Forms.DataVisualization.Charting.IntervalAutoMode
-Imports LegendStyle = System.Windows.Forms.DataVisualization.Charting.LegendStyle
-Imports MarkerStyle = System.Windows.Forms.DataVisualization.Charting.MarkerStyle
-Imports SeriesChartType = System.Windows.Forms.DataVisualization.Charting.SeriesChartType
 
 ''' <summary>
 ''' Public fields here are shared across the namespace without qualification, while the Dim fields
@@ -324,7 +319,6 @@ Module Common_Procedures
 
     Private Sub ScaleControlFonts(parent As Control, scale As Single)
         parent.Font = New Font(parent.Font.FontFamily, parent.Font.Size * scale, parent.Font.Style)
-        Dim x = CSng(Math.Round(parent.Font.Size * scale, 1))
         For Each ctl As Control In parent.Controls
             ScaleControlFonts(ctl, scale)
         Next

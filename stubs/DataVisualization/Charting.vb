@@ -24,10 +24,6 @@ Namespace Global.System.Windows.Forms.DataVisualization.Charting
         VariableCount
     End Enum
 
-    Public Enum LegendStyle
-        Column
-    End Enum
-
     Public Enum AxisType
         Primary
     End Enum
