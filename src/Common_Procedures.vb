@@ -806,7 +806,7 @@ Module Common_Procedures
             ' of 2.4, so a Buy label goes at 10.4 and a Sell label at 12.4. When the high equals
             ' the low, the marker sits on the price itself.
             Dim offset As Single = CSng((highs(i) - lows(i)) * 1.2)
-            If signals(i) = 1 Then
+            If signals(i) = TradeSignal.Buy Then
                 Dim idx = signalSeries.Points.AddXY(i, lows(i) + offset)
                 With signalSeries.Points(idx)
                     .Label = "▲"
@@ -815,7 +815,7 @@ Module Common_Procedures
                     .Font = New Font("Arial", 12, FontStyle.Bold)
                 End With
 
-            ElseIf signals(i) = -1 Then
+            ElseIf signals(i) = TradeSignal.Sell Then
                 Dim idx = signalSeries.Points.AddXY(i, highs(i) + offset)
                 With signalSeries.Points(idx)
                     .Label = "▼"
