@@ -49,22 +49,15 @@ Module LoadTradingData
         Dim newFile As String
         Dim fromDate As Date = DateTime.Today.AddDays(-365)
         Dim toDate As Date = DateTime.Today
-        Dim highestDate As DateTime
-        Dim outfile As StreamWriter
         Dim TmpFile As String
-        Dim outfile2 As StreamWriter
         Dim symbols As New Queue(Of String)
         Dim portfolioSymbols As New Queue(Of String)
-        Dim retryCount As Integer
         Dim requestCount As Integer
         Dim symbl As String
         Dim tickr As String = ""
         Dim line As String
-        Dim templine As String
-        Dim filepath As String
         Dim response As HttpResponseMessage
         Dim delay As Integer
-        Dim responseBody As String
         Dim hasError As Boolean = False
         Dim dateString As String
         Dim openPrice As String
@@ -95,7 +88,6 @@ Module LoadTradingData
                 symbl = portfolioSymbols.Dequeue
                 Dim tmpSym As String = symbols.Dequeue
                 tmpSym = tmpSym.Trim.ToUpper
-                Dim recordCount As Integer
                 ' The file name has already been dequeued, so skipping here keeps the two queues
                 ' aligned.
                 If tmpSym = Nothing Or tmpSym = "" Then
@@ -213,21 +205,11 @@ Reselect:
                         ' reversing writes the CSV in ascending date order.
                         For Each p In data.EnumerateObject.Reverse
                             dateString = p.Name
-                            doc = p.Value
-                            doc = doc.GetProperty("1. open")
-                            openPrice = doc.GetString
-                            doc = p.Value
-                            doc = doc.GetProperty("2. high")
-                            highPrice = doc.GetString
-                            doc = p.Value
-                            doc = doc.GetProperty("3. low")
-                            lowPrice = doc.GetString
-                            doc = p.Value
-                            doc = doc.GetProperty("4. close")
-                            closePrice = doc.GetString
-                            doc = p.Value
-                            doc = doc.GetProperty("5. volume")
-                            volume = doc.GetString
+                            openPrice = p.Value.GetProperty("1. open").GetString
+                            highPrice = p.Value.GetProperty("2. high").GetString
+                            lowPrice = p.Value.GetProperty("3. low").GetString
+                            closePrice = p.Value.GetProperty("4. close").GetString
+                            volume = p.Value.GetProperty("5. volume").GetString
 
                             ' dateString is already yyyy-MM-dd text; a format specifier has no
                             ' effect on a string argument.
@@ -241,18 +223,12 @@ Reselect:
                         Using jsonTest As JsonDocument = JsonDocument.Parse(ResponseText)
                             doc = jsonTest.RootElement
                             For Each record In doc.EnumerateArray
-                                doc = record.GetProperty("date")
-                                Dim recordDate As DateTime = DateTime.Parse(doc.GetString(), Nothing, Globalization.DateTimeStyles.AdjustToUniversal)
-                                doc = record.GetProperty("open")
-                                Dim openValue As Decimal = doc.GetDecimal
-                                doc = record.GetProperty("high")
-                                Dim highValue As Decimal = doc.GetDecimal
-                                doc = record.GetProperty("low")
-                                Dim lowValue As Decimal = doc.GetDecimal
-                                doc = record.GetProperty("close")
-                                Dim closeValue As Decimal = doc.GetDecimal
-                                doc = record.GetProperty("volume")
-                                Dim volumeValue As Long = doc.GetInt64
+                                Dim recordDate As DateTime = DateTime.Parse(record.GetProperty("date").GetString(), Nothing, Globalization.DateTimeStyles.AdjustToUniversal)
+                                Dim openValue As Decimal = record.GetProperty("open").GetDecimal
+                                Dim highValue As Decimal = record.GetProperty("high").GetDecimal
+                                Dim lowValue As Decimal = record.GetProperty("low").GetDecimal
+                                Dim closeValue As Decimal = record.GetProperty("close").GetDecimal
+                                Dim volumeValue As Long = record.GetProperty("volume").GetInt64
                                 tempText.AppendLine(String.Format(Globalization.CultureInfo.InvariantCulture, "{0:yyyy-MM-dd},{1},{2},{3},{4},{5}", recordDate, openValue, highValue,
                                          lowValue, closeValue, volumeValue))
                             Next

@@ -5,13 +5,12 @@ Public Class frmLoading
             Me.Location = New Point(.Left + (.Width - Me.Width) \ 2, .Top + (.Height - Me.Height) \ 2)
         End With
         With Me
-            Dim line1 As String = "Loading Trading Data" & vbCrLf & "Please Wait"
             .ControlBox = False
             .FormBorderStyle = FormBorderStyle.FixedDialog
             .TopMost = True
 
             ProgressBar1.Style = ProgressBarStyle.Marquee
-            Label1.Text = line1
+            Label1.Text = "Loading Trading Data" & vbCrLf & "Please Wait"
         End With
 
     End Sub
