@@ -51,9 +51,9 @@ Module LoadTradingData
         Dim toDate As Date = DateTime.Today
         Dim TmpFile As String
         Dim symbols As New Queue(Of String)
-        Dim portfolioSymbols As New Queue(Of String)
+        Dim companies As New Queue(Of String)
         Dim requestCount As Integer
-        Dim symbl As String
+        Dim company As String
         Dim tickr As String = ""
         Dim line As String
         Dim response As HttpResponseMessage
@@ -73,7 +73,7 @@ Module LoadTradingData
         ' the second is the ticker. Both queues are dequeued together, so they stay aligned.
         For Each line In TradingEngine.MyPortfolio
             Dim parts As String() = Split(line, ",")
-            portfolioSymbols.Enqueue(parts(0))
+            companies.Enqueue(parts(0))
             symbols.Enqueue(parts(1))
         Next
         TradingEngine.Cursor = Cursors.WaitCursor
@@ -85,7 +85,7 @@ Module LoadTradingData
             client.DefaultRequestHeaders.Add("User-Agent", "Mozilla/5.0")
 
             While symbols.Count > 0
-                symbl = portfolioSymbols.Dequeue
+                company = companies.Dequeue
                 Dim tmpSym As String = symbols.Dequeue
                 tmpSym = tmpSym.Trim.ToUpper
                 ' The file name has already been dequeued, so skipping here keeps the two queues
@@ -94,8 +94,8 @@ Module LoadTradingData
                     Continue While
                 End If
                 tickr = ConvertSymbol(tmpSym, APIProvider)
-                newFile = System.IO.Path.Combine(DataPath, symbl & ".csv")
-                TmpFile = System.IO.Path.Combine(DataPath, symbl & ".tmp")
+                newFile = System.IO.Path.Combine(DataPath, company & ".csv")
+                TmpFile = System.IO.Path.Combine(DataPath, company & ".tmp")
 
                 ' skip symbols whose data file is empty
                 Dim fileInfo As New FileInfo(newFile)
@@ -128,7 +128,7 @@ Reselect:
                     ' Answering Yes still reads the body, and the empty or error checks below
                     ' decide whether it is used.
                     If Not response.IsSuccessStatusCode Then
-                        If MsgBox("Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Error loading data for " & symbl) = MsgBoxResult.No Then
+                        If MsgBox("Do you want to continue?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Error loading data for " & company) = MsgBoxResult.No Then
                             frmLoading.Close()
                             TradingEngine.Cursor = Cursors.Default
                             Exit Function
@@ -256,7 +256,7 @@ Reselect:
                     Await Task.Delay(delay)
 
                 Catch ex As Exception
-                    MsgBox("Download failed for " & symbl)
+                    MsgBox("Download failed for " & company)
 
                 End Try
             End While
